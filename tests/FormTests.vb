@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.IO
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -21,9 +20,10 @@ Public Class FormTests
         Return Path.Combine(folder, name)
     End Function
 
-    Private Function Open() As Form1
+    ''' <summary>Shows Form1 in the game folder; boxes are the captions of the boxes its start shows.</summary>
+    Private Function Open(ParamArray boxes As String()) As Form1
         Dim form = MoveTo(New Form1(), folder)
-        Assert.Empty(Answer(AddressOf form.Show))
+        Assert.Equal(boxes, Answer(AddressOf form.Show))
         Return form
     End Function
 
@@ -45,8 +45,7 @@ Public Class FormTests
     <Fact>
     Public Sub WrongFolderDisablesLaunch()
         File.Delete(InGame("PsuIlluminus.exe"))
-        Dim form = MoveTo(New Form1(), folder)
-        Assert.Equal({"エラー"}, Answer(AddressOf form.Show))
+        Dim form = Open("エラー")
         Assert.False(form.ComboBox1.Enabled)
         Assert.False(form.Button1.Enabled)
         Assert.False(form.CheckBox1.Enabled)

@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.IO
 
 ''' <summary>Job 8: ForcingAA.exe started in a game folder with a command-line switch, as a user starts it.</summary>
