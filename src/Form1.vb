@@ -88,10 +88,11 @@ Public Class Form1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim psuOpt As String = "-PSU"
         If CheckBox1.Checked = True Then
-            ' From here on the copy source is the story-mode executable. The field keeps this
-            ' value for the rest of the session, even if the box is unchecked later.
+            ' For this launch the copy source is the story-mode executable.
             PsuIlluminus = PsuIlluminusOff
             psuOpt = "-PSU -OFF"
+        Else
+            PsuIlluminus = StCurrentDir + "\PsuIlluminus.exe"
         End If
 
         ' Form1_Load restores ComboBox1 from this value on the next start.
@@ -225,7 +226,7 @@ Public Class Form1
                 If System.IO.File.Exists(selPath + "\" + atiumFile) Then
                     ' Both paths are quoted so folders with spaces reach expand.exe as single
                     ' arguments. The profile is expanded as atiumdag.dll beside the game.
-                    System.Diagnostics.Process.Start(ExtCmd, """" + selPath + "\" + atiumFile + """ """ + Atiumdag + """")
+                    System.Diagnostics.Process.Start(ExtCmd, """" + selPath + "\" + atiumFile + """ """ + Atiumdag + """").WaitForExit()
                     MessageBox.Show("プロファイルの展開が終了しました。", "おしらせ", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                     ' Button3 and Label5 change only if the expanded file is actually present.
                     If System.IO.File.Exists(Atiumdag) Then

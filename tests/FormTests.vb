@@ -98,6 +98,19 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub UncheckedStoryBoxLaunchesOnlineAgain()
+        Dim form = Open()
+        form.ComboBox1.SelectedIndex = 2
+        form.CheckBox1.Checked = True
+        Assert.Empty(Answer(AddressOf form.Button1.PerformClick))
+        Assert.Equal({"PsuIlluminusOff.exe -PSU -OFF"}, Started(folder))
+        form.CheckBox1.Checked = False
+        Assert.Empty(Answer(AddressOf form.Button1.PerformClick))
+        Assert.Equal("PsuIlluminus.exe -PSU", Started(folder, 2).Last())
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub LaunchCopiesOnlyWhenTimesDiffer()
         Dim form = Open()
         Dim copy = InGame("bioshock.exe")
@@ -136,12 +149,8 @@ Public Class FormTests
                                                    form.FolderBrowserDialog1.SelectedPath = drivers
                                                    Ok(box)
                                                End Sub
-        Dim afterExpand As Action(Of Form) = Sub(box)
-                                                 WaitFor(Function() File.Exists(InGame("atiumdag.dll")))
-                                                 Ok(box)
-                                             End Sub
         Assert.Equal({"任意のプロファイルを選択する", "Browse For Folder", "おしらせ", "Browse For Folder", "おしらせ"},
-                     Answer(AddressOf form.Button2.PerformClick, Ok, Ok, chooseDrivers, Ok, afterExpand))
+                     Answer(AddressOf form.Button2.PerformClick, Ok, Ok, chooseDrivers))
         Assert.Equal("profile", File.ReadAllText(InGame("atiumdag.dll")))
         Assert.True(form.Button3.Enabled)
         Assert.Equal(Color.Blue, form.Label5.ForeColor)
