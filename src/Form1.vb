@@ -33,7 +33,7 @@ Public Class Form1
                 If 1 < args.Length Then
                     ' Only the first argument is read. The four spellings listed are the only
                     ' matches, so "-Bs" or any other text falls through and the form simply opens.
-                    Select Case args(1).ToString()
+                    Select Case args(1)
                         Case "-bs", "/bs", "-BS", "/BS"
                             If Not System.IO.File.Exists(bioshock) Then
                                 System.IO.File.Copy(PsuIlluminus, bioshock, True)
