@@ -15,16 +15,16 @@ Public Class Form1
         ComboBox1.SelectedIndex = My.Settings.CbIndex '前回終了時にセットした選択項目をロード
         If Not System.IO.File.Exists(PsuIlluminus) Then
             MessageBox.Show("このディレクトリにPSUはないみたいですよ。" +
-                            Chr(&HA) + Chr(&HD) + "このソフトはPSUの実行ファイル（PsuIlluminus.exe）がある" +
+                            vbLf + vbCr + "このソフトはPSUの実行ファイル（PsuIlluminus.exe）がある" +
                             "ディレクトリに置いてください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             ComboBox1.Enabled = False
             Button1.Enabled = False
             CheckBox1.Enabled = False
             Label1.ForeColor = Color.Red
             Label1.Text = "ForcingAA.exe を配置するディレクトリが間違っているみたいです。" +
-                             Chr(&HD) + Chr(&HA) +
+                             vbCrLf +
                              "このソフトは、PSUがインストールされた（PsuIlluminus.exeがある）フォルダに" +
-                            Chr(&HD) + Chr(&HA) + "手動でコピーを行ってから実行してください。"
+                            vbCrLf + "手動でコピーを行ってから実行してください。"
         Else
 
             Try
@@ -158,7 +158,7 @@ Public Class Form1
             End If
 
             MessageBox.Show("起動用の一時ファイルを削除しました。" +
-                            Chr(&HA) + Chr(&HD) + "別途、この実行ファイル（ForcingAA.exe）と" +
+                            vbLf + vbCr + "別途、この実行ファイル（ForcingAA.exe）と" +
                             "ユーザーフォルダに作られたアプリケーション設定ファイル（user.config）を" +
                             "エクスプローラなどから削除してください。",
                             "ご利用ありがとうございました！", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
@@ -173,37 +173,37 @@ Public Class Form1
         Select Case ComboBox1.SelectedIndex
             Case 0
                 Label1.Text = "BIOSHOCK と同様のアンチエイリアスをかけて起動します。" + _
-                Chr(&HA) + Chr(&HD) + "通常の使用では、これを選択してください。" + _
-                Chr(&HA) + Chr(&HD) + "このモードで起動した場合、一切の公式サポートを自粛してください。" + _
-                Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + "このモードでの直接起動パラメータは「-bs」です。" + _
-                Chr(&HA) + Chr(&HD)
+                vbLf + vbCr + "通常の使用では、これを選択してください。" + _
+                vbLf + vbCr + "このモードで起動した場合、一切の公式サポートを自粛してください。" + _
+                vbLf + vbCr + vbLf + vbCr + "このモードでの直接起動パラメータは「-bs」です。" + _
+                vbLf + vbCr
                 CheckBox1.Enabled = True
             Case 1
                 Label1.Text = "Unreal Tournament 3 と同様のアンチエイリアスをかけて起動します。" + _
-                Chr(&HA) + Chr(&HD) + "BIOSHOCK 互換モードでパフォーマンス的な問題がある場合、" + _
-                Chr(&HA) + Chr(&HD) + "これを選択すると部分的に改善する可能性があるかもしれません。" + _
-                Chr(&HA) + Chr(&HD) + "このモードで起動した場合、一切の公式サポートを自粛してください。" + _
-                Chr(&HA) + Chr(&HD) + "このモードでの直接起動パラメータは「-ut」です。" + _
-                Chr(&HA) + Chr(&HD)
+                vbLf + vbCr + "BIOSHOCK 互換モードでパフォーマンス的な問題がある場合、" + _
+                vbLf + vbCr + "これを選択すると部分的に改善する可能性があるかもしれません。" + _
+                vbLf + vbCr + "このモードで起動した場合、一切の公式サポートを自粛してください。" + _
+                vbLf + vbCr + "このモードでの直接起動パラメータは「-ut」です。" + _
+                vbLf + vbCr
                 CheckBox1.Enabled = True
             Case 2
                 Label1.Text = "アンチエイリアスをかけないでPSUを通常起動します。" + _
-                Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + "このモードでの直接起動パラメータは「-nm」です。" + _
-                Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD)
+                vbLf + vbCr + vbLf + vbCr + "このモードでの直接起動パラメータは「-nm」です。" + _
+                vbLf + vbCr + vbLf + vbCr + vbLf + vbCr + vbLf + vbCr
                 CheckBox1.Enabled = True
             Case 3
                 Label1.Text = "PSUのオプションを起動します。" + _
-                Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + "解像度や画質を変更する場合などは、これを選択してください。" + _
-                Chr(&HA) + Chr(&HD) + "オプション画面を閉じると標準のランチャーが起動しますので、" + _
-                Chr(&HA) + Chr(&HD) + "不要な場合はEXITをクリックして終了してください。" + _
-                Chr(&HA) + Chr(&HD)
+                vbLf + vbCr + vbLf + vbCr + "解像度や画質を変更する場合などは、これを選択してください。" + _
+                vbLf + vbCr + "オプション画面を閉じると標準のランチャーが起動しますので、" + _
+                vbLf + vbCr + "不要な場合はEXITをクリックして終了してください。" + _
+                vbLf + vbCr
                 ' The data binding in the designer writes this change straight into the PsuOff
                 ' setting.
                 CheckBox1.Checked = False
                 CheckBox1.Enabled = False
             Case 4
                 Label1.Text = "PSUの標準ランチャーを起動します。" + _
-                Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD)
+                vbLf + vbCr + vbLf + vbCr + vbLf + vbCr + vbLf + vbCr + vbLf + vbCr
                 CheckBox1.Checked = False
                 CheckBox1.Enabled = False
         End Select
@@ -215,8 +215,8 @@ Public Class Form1
         Dim atiumFile As String = "atiumdag.dl_"
         MessageBox.Show("任意のCatalystのドライバフォルダからプロファイルのみを抽出する事で、" +
                         "現在のCatalystとは違うバージョンのプロファイルを適用することができます。" +
-                        Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + "抽出したいバージョンのCatalystのインストーラの中にあるドライバフォルダを選択してください。" +
-                        Chr(&HA) + Chr(&HD) + Chr(&HA) + Chr(&HD) + "意味がよく分からない場合は、このソフトをダウンロードしたWebサイトも参考にしてみてください。", "任意のプロファイルを選択する", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+                        vbLf + vbCr + vbLf + vbCr + "抽出したいバージョンのCatalystのインストーラの中にあるドライバフォルダを選択してください。" +
+                        vbLf + vbCr + vbLf + vbCr + "意味がよく分からない場合は、このソフトをダウンロードしたWebサイトも参考にしてみてください。", "任意のプロファイルを選択する", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         ' The loop repeats until a folder holding the profile is chosen or the dialog is
         ' cancelled.
         Do
@@ -250,7 +250,7 @@ Public Class Form1
             If System.IO.File.Exists(Atiumdag) Then
                 System.IO.File.Delete(Atiumdag)
             End If
-            MessageBox.Show("プロファイルを削除しました。" + Chr(&HA) + Chr(&HD) +
+            MessageBox.Show("プロファイルを削除しました。" + vbLf + vbCr +
                             "以降は Catalyst 標準のプロファイルが適用されます。", "おしらせ", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             ' The controls are reset only after the delete succeeded. On an error they keep
             ' showing the extracted profile.
